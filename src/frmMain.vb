@@ -263,9 +263,9 @@ Public Class frmMain
 
         With Me.DataGridView_Klasor
 
-            .DataSource = dtKayitlar_Klasor
             dtKayitlar_Klasor.Columns.Add("id", GetType(Integer))
             dtKayitlar_Klasor.Columns.Add("Folder")
+            .DataSource = dtKayitlar_Klasor
 
             .Columns(0).Width = 80
             .Columns(1).Width = 400
