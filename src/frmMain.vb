@@ -411,11 +411,12 @@ Public Class frmMain
         Dim folder_path As String = parameters.folder_path
         Dim sync_folder_path As String = parameters.sync_folder_path
 
-        ' Colons are stripped so the source path becomes relative and Path.Combine appends it
-        ' instead of returning it. For example, C:\Docs under D:\OneDrive maps to
-        ' D:\OneDrive\C\Docs. The change, create, delete and rename workers build targets the same
+        ' Colons and a leading directory separator are stripped so the source path becomes
+        ' relative and Path.Combine appends it instead of returning it. For example, C:\Docs under
+        ' D:\OneDrive maps to D:\OneDrive\C\Docs, and /home/u/docs under /sync maps to
+        ' /sync/home/u/docs. The change, create, delete and rename workers build targets the same
         ' way and must stay in step.
-        Dim target_path As String = IO.Path.Combine(sync_folder_path, folder_path.Replace(":", ""))
+        Dim target_path As String = IO.Path.Combine(sync_folder_path, folder_path.Replace(":", "").TrimStart(IO.Path.DirectorySeparatorChar))
         ' A mirror that already exists is left as it is. Only a missing one is copied in full.
         If Not My.Computer.FileSystem.DirectoryExists(target_path) Then
             Try
@@ -523,7 +524,7 @@ Public Class frmMain
             GoTo finish
         End Try
 
-        Dim target_path As String = IO.Path.Combine(sync_folder_path, e.FullPath.Replace(":", ""))
+        Dim target_path As String = IO.Path.Combine(sync_folder_path, e.FullPath.Replace(":", "").TrimStart(IO.Path.DirectorySeparatorChar))
         ' A change on a directory itself is not copied. Files inside it raise their own events.
         If isDir Then
 
@@ -597,7 +598,7 @@ finish:
             GoTo finish
         End Try
 
-        Dim target_path As String = IO.Path.Combine(sync_folder_path, e.FullPath.Replace(":", ""))
+        Dim target_path As String = IO.Path.Combine(sync_folder_path, e.FullPath.Replace(":", "").TrimStart(IO.Path.DirectorySeparatorChar))
         If isDir Then
             Try
                 My.Computer.FileSystem.CopyDirectory(e.FullPath, target_path, True)
@@ -652,7 +653,7 @@ finish:
         Dim e = parameters.file_system_event_args
         Dim sync_folder_path As String = parameters.sync_folder_path
 
-        Dim target_path As String = IO.Path.Combine(sync_folder_path, e.FullPath.Replace(":", ""))
+        Dim target_path As String = IO.Path.Combine(sync_folder_path, e.FullPath.Replace(":", "").TrimStart(IO.Path.DirectorySeparatorChar))
         ' The source is already gone, so the mirror itself is checked to tell a folder from a
         ' file.
         If My.Computer.FileSystem.DirectoryExists(target_path) Then
@@ -727,8 +728,8 @@ finish:
             GoTo finish
         End Try
 
-        Dim source_path As String = IO.Path.Combine(sync_folder_path, e.OldFullPath.Replace(":", ""))
-        Dim target_path As String = IO.Path.Combine(sync_folder_path, e.FullPath.Replace(":", ""))
+        Dim source_path As String = IO.Path.Combine(sync_folder_path, e.OldFullPath.Replace(":", "").TrimStart(IO.Path.DirectorySeparatorChar))
+        Dim target_path As String = IO.Path.Combine(sync_folder_path, e.FullPath.Replace(":", "").TrimStart(IO.Path.DirectorySeparatorChar))
         If isDir Then
             If My.Computer.FileSystem.DirectoryExists(source_path) Then
                 Try

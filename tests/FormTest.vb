@@ -94,6 +94,7 @@ Public MustInherit Class FormTest
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each form In started
             If form.btnDurdur.Enabled Then
+                form.Show()
                 Pump(Function() Not form.LabelKayitSayisi_Watcher.Text.Contains("thread"))
                 form.btnDurdur.PerformClick()
             End If
