@@ -27,8 +27,9 @@ Public MustInherit Class FormTest
 
     Public Sub New()
         Directory.CreateDirectory(Temp)
-        ' The tables are emptied beside the program's own connection, through the SQLite file
-        ' that the stand-in for the Jet provider keeps.
+        ' The program's connection makes the database on its first opening. The tables are then
+        ' emptied beside it, through the SQLite file that the stand-in for the Jet provider keeps.
+        If baglanti.cnDatabaseLokalAyarlar.State <> ConnectionState.Open Then baglanti.cnDatabaseLokalAyarlar.Open()
         Using database As New SqliteConnection("Data Source=" & Path.Combine(dosya_konumlari.strstrPathAppDir, "LokalAyarlar.mdb"))
             database.Open()
             Using cmdDelete As New SqliteCommand("DELETE FROM folders; DELETE FROM ayarlar", database)
