@@ -38,10 +38,6 @@ Namespace Global.System.Data.OleDb
             End If
         End Sub
 
-        Public Sub Close()
-            Sqlite.Close()
-        End Sub
-
     End Class
 
     Public Class OleDbParameterCollection
