@@ -190,7 +190,7 @@ Public Class frmMain
     Public Delegate Sub delegate_SubWithoutParameters()
     Private Sub increaseThreadCount()
 
-        Me.thread_count += 1
+        Threading.Interlocked.Increment(Me.thread_count)
         ' Invoke is used because this can be called from watcher threads. On the UI thread it runs
         ' directly.
         Me.Invoke(New delegate_SubWithoutParameters(AddressOf updateWatcherCountLabel))
@@ -199,7 +199,7 @@ Public Class frmMain
 
     Private Sub decreaseThreadCount()
 
-        Me.thread_count -= 1
+        Threading.Interlocked.Decrement(Me.thread_count)
         Me.Invoke(New delegate_SubWithoutParameters(AddressOf updateWatcherCountLabel))
 
     End Sub

@@ -100,6 +100,22 @@ Public Class MonitoringTests
     End Sub
 
     <Fact>
+    Public Sub ManyChangesAtOnceAreAllCountedOff()
+        Dim form = Prepare(oneDrive, googleDrive)
+        StartMonitoring(form)
+        ' Files written together raise events on the watcher's threads while earlier copies finish.
+        Parallel.For(0, 2000, Sub(i) File.WriteAllText(Path.Combine(watched, i & ".txt"), "x"))
+        For Each syncFolder In {oneDrive, googleDrive}
+            Pump(Function() Directory.GetFiles(Mirror(syncFolder, watched)).Length = 2001)
+        Next
+        Pump(Function() Not form.LabelKayitSayisi_Watcher.Text.Contains("thread"))
+
+        Assert.Equal("1 watcher is running...", form.LabelKayitSayisi_Watcher.Text)
+        form.btnDurdur.PerformClick()
+        Assert.True(form.btnBaslat.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub StopMonitoringEndsTheWatchers()
         Dim form = Prepare(oneDrive)
         StartMonitoring(form)
