@@ -213,7 +213,9 @@ Public Class frmMain
     Private Sub removePendingEvent(ByVal event_key As String)
 
         Try
-            dicPendingEvents.Remove(event_key)
+            SyncLock dicPendingEvents
+                dicPendingEvents.Remove(event_key)
+            End SyncLock
         Catch ex As Exception
 
         End Try
@@ -477,10 +479,12 @@ Public Class frmMain
         ' Created and Changed share one key prefix. While either is pending for a path, both kinds
         ' of event for that path are dropped.
         Dim event_key As String = "OnCreatedOnChanged" & e.FullPath
-        If getDoesPendingEventExist(event_key) Then Exit Sub
-        ' The key is added once per event, but every sync folder worker removes it, so it lasts
-        ' only until the first worker finishes.
-        addPendingEvent(event_key)
+        SyncLock dicPendingEvents
+            If getDoesPendingEventExist(event_key) Then Exit Sub
+            ' The key is added once per event, but every sync folder worker removes it, so it lasts
+            ' only until the first worker finishes.
+            addPendingEvent(event_key)
+        End SyncLock
 
         For Each sync_folder_path As String In sync_folder_paths
             Dim t As New Threading.Thread(AddressOf workerOnChanged)
@@ -555,8 +559,10 @@ finish:
         If getFileExtensionIsExcluded(e.FullPath) = True Then Exit Sub
 
         Dim event_key As String = "OnCreatedOnChanged" & e.FullPath
-        If getDoesPendingEventExist(event_key) Then Exit Sub
-        addPendingEvent(event_key)
+        SyncLock dicPendingEvents
+            If getDoesPendingEventExist(event_key) Then Exit Sub
+            addPendingEvent(event_key)
+        End SyncLock
 
         For Each sync_folder_path As String In sync_folder_paths
             Dim t As New Threading.Thread(AddressOf workerOnCreated)
@@ -631,8 +637,10 @@ finish:
         If getFileExtensionIsExcluded(e.FullPath) = True Then Exit Sub
 
         Dim event_key As String = "OnDeleted" & e.FullPath
-        If getDoesPendingEventExist(event_key) Then Exit Sub
-        addPendingEvent(event_key)
+        SyncLock dicPendingEvents
+            If getDoesPendingEventExist(event_key) Then Exit Sub
+            addPendingEvent(event_key)
+        End SyncLock
 
         For Each sync_folder_path As String In sync_folder_paths
             Dim t As New Threading.Thread(AddressOf workerOnDeleted)
@@ -690,8 +698,10 @@ finish:
         If getFileExtensionIsExcluded(e.FullPath) = True Then Exit Sub
 
         Dim event_key As String = "OnRenamed" & e.FullPath
-        If getDoesPendingEventExist(event_key) Then Exit Sub
-        addPendingEvent(event_key)
+        SyncLock dicPendingEvents
+            If getDoesPendingEventExist(event_key) Then Exit Sub
+            addPendingEvent(event_key)
+        End SyncLock
 
         For Each sync_folder_path As String In sync_folder_paths
             Dim t As New Threading.Thread(AddressOf workerOnRenamed)
