@@ -6,6 +6,6 @@ Public Module baglanti
     ''' The local settings database, a Jet (Access) file in the program's folder. frmMain's Load
     ''' opens it.
     ''' </summary>
-    Public cnDatabaseLokalAyarlar As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & IO.Path.Combine(dosya_konumlari.strstrPathAppDir, "LokalAyarlar.mdb"))
+    Public cnDatabaseLokalAyarlar As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & IO.Path.Combine(dosya_konumlari.strPathAppDir, "LokalAyarlar.mdb"))
 
 End Module

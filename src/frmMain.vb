@@ -441,7 +441,7 @@ Public Class frmMain
         If Not chkLogErrors.Checked Then Exit Sub
 
         Try
-            Dim log_path As String = IO.Path.Combine(dosya_konumlari.strstrPathAppDir, "error_log.txt")
+            Dim log_path As String = IO.Path.Combine(dosya_konumlari.strPathAppDir, "error_log.txt")
             If Not IO.File.Exists(log_path) Then
                 Dim sw As IO.StreamWriter = IO.File.CreateText(log_path)
                 sw.WriteLine(error_text)

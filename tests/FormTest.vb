@@ -15,7 +15,7 @@ Public MustInherit Class FormTest
     ''' <summary>The name the program gives its Run value: its product name.</summary>
     Protected Const RunValueName As String = "CloudFolderSync"
     Protected ReadOnly Temp As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-    Protected ReadOnly ErrorLog As String = Path.Combine(dosya_konumlari.strstrPathAppDir, "error_log.txt")
+    Protected ReadOnly ErrorLog As String = Path.Combine(dosya_konumlari.strPathAppDir, "error_log.txt")
     ''' <summary>The text of each message box, in the order shown. Each is answered with its first button.</summary>
     Protected ReadOnly Messages As New List(Of String)
     ''' <summary>What the next folder dialogs choose; Nothing cancels.</summary>
@@ -30,7 +30,7 @@ Public MustInherit Class FormTest
         ' The program's connection makes the database on its first opening. The tables are then
         ' emptied beside it, through the SQLite file that the stand-in for the Jet provider keeps.
         If baglanti.cnDatabaseLokalAyarlar.State <> ConnectionState.Open Then baglanti.cnDatabaseLokalAyarlar.Open()
-        Using database As New SqliteConnection("Data Source=" & Path.Combine(dosya_konumlari.strstrPathAppDir, "LokalAyarlar.mdb"))
+        Using database As New SqliteConnection("Data Source=" & Path.Combine(dosya_konumlari.strPathAppDir, "LokalAyarlar.mdb"))
             database.Open()
             Using cmdDelete As New SqliteCommand("DELETE FROM folders; DELETE FROM ayarlar", database)
                 cmdDelete.ExecuteNonQuery()
