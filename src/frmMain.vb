@@ -257,7 +257,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub frmAyarlar_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         If baglanti.cnDatabaseLokalAyarlar.State <> ConnectionState.Open Then baglanti.cnDatabaseLokalAyarlar.Open()
 
