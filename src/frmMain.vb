@@ -489,7 +489,6 @@ Public Class frmMain
         For Each sync_folder_path As String In sync_folder_paths
             Dim t As New Threading.Thread(AddressOf workerOnChanged)
             Dim p As New veri_tipleri.structure_parameters
-            p.sender_object = sender
             p.file_system_event_args = e
             p.sync_folder_path = sync_folder_path
             p.event_key = event_key
@@ -501,7 +500,6 @@ Public Class frmMain
 
     Private Sub workerOnChanged(ByVal parameters As veri_tipleri.structure_parameters)
 
-        Dim sender = parameters.sender_object
         Dim e = parameters.file_system_event_args
         Dim sync_folder_path As String = parameters.sync_folder_path
 
@@ -567,7 +565,6 @@ finish:
         For Each sync_folder_path As String In sync_folder_paths
             Dim t As New Threading.Thread(AddressOf workerOnCreated)
             Dim p As New veri_tipleri.structure_parameters
-            p.sender_object = sender
             p.file_system_event_args = e
             p.sync_folder_path = sync_folder_path
             p.event_key = event_key
@@ -579,7 +576,6 @@ finish:
 
     Private Sub workerOnCreated(ByVal parameters As veri_tipleri.structure_parameters)
 
-        Dim sender = parameters.sender_object
         Dim e = parameters.file_system_event_args
         Dim sync_folder_path As String = parameters.sync_folder_path
 
@@ -645,7 +641,6 @@ finish:
         For Each sync_folder_path As String In sync_folder_paths
             Dim t As New Threading.Thread(AddressOf workerOnDeleted)
             Dim p As New veri_tipleri.structure_parameters
-            p.sender_object = sender
             p.file_system_event_args = e
             p.sync_folder_path = sync_folder_path
             p.event_key = event_key
@@ -657,7 +652,6 @@ finish:
 
     Private Sub workerOnDeleted(ByVal parameters As veri_tipleri.structure_parameters)
 
-        Dim sender = parameters.sender_object
         Dim e = parameters.file_system_event_args
         Dim sync_folder_path As String = parameters.sync_folder_path
 
@@ -706,7 +700,6 @@ finish:
         For Each sync_folder_path As String In sync_folder_paths
             Dim t As New Threading.Thread(AddressOf workerOnRenamed)
             Dim p As New veri_tipleri.structure_parameters
-            p.sender_object = sender
             p.renamed_event_args = e
             p.sync_folder_path = sync_folder_path
             p.event_key = event_key
@@ -722,7 +715,6 @@ finish:
     ''' </summary>
     Private Sub workerOnRenamed(ByVal parameters As veri_tipleri.structure_parameters)
 
-        Dim sender = parameters.sender_object
         Dim e As System.IO.RenamedEventArgs = parameters.renamed_event_args
         Dim sync_folder_path As String = parameters.sync_folder_path
 
@@ -888,7 +880,6 @@ finish:
             cmdDelete.ExecuteNonQuery()
 
         Catch ex As Exception
-            Dim sHata As String = ex.Message
             If show_dialogs Then
                 MsgBox("An error has occured." & vbCrLf & ex.Message)
             End If
@@ -936,7 +927,6 @@ finish:
             End If
 
         Catch ex As Exception
-            Dim sHata As String = ex.Message
             MsgBox("An error has occured." & vbCrLf & ex.Message)
             Exit Sub
         End Try

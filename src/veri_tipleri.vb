@@ -13,7 +13,6 @@ Public Module veri_tipleri
     ''' folder.
     ''' </summary>
     Public Structure structure_parameters
-        Public sender_object As Object
         Public file_system_event_args As IO.FileSystemEventArgs
         Public renamed_event_args As IO.RenamedEventArgs
         Public sync_folder_path As String
